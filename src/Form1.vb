@@ -291,7 +291,7 @@ Public Class Form1
                 If zeroRow <> -1 Then Exit For
             Next
 
-            For Each dir In directions
+            For Each dir As Direction In directions
                 Dim newRow = zeroRow + dir.dr
                 Dim newCol = zeroCol + dir.dc
 
