@@ -221,14 +221,14 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' The search starts from the values typed in the input grid, not from board, so a layout made
-    ''' by Shuffle is not what gets solved. The board is overwritten only when the goal is reached.
+    ''' The search starts from board, the layout shown, whether Shuffle or Load Input put it there.
+    ''' The board is overwritten only when the goal is reached.
     ''' </summary>
     Private Sub Solve()
         Dim startBoard(2, 2) As Integer
         For i As Integer = 0 To 2
             For j As Integer = 0 To 2
-                startBoard(i, j) = CInt(dgvInput.Rows(i).Cells(j).Value)
+                startBoard(i, j) = board(i, j)
             Next
         Next
 
