@@ -244,10 +244,10 @@ Public Class Form1
         visited.Add(Serialize(startBoard))
 
         Dim directions As New List(Of Direction) From {
-            New Direction(0, -1, "Left"),
-            New Direction(-1, 0, "Up"),
-            New Direction(0, 1, "Right"),
-            New Direction(1, 0, "Down")
+            New Direction(0, -1, "Right"),
+            New Direction(-1, 0, "Down"),
+            New Direction(0, 1, "Left"),
+            New Direction(1, 0, "Up")
         }
 
 
