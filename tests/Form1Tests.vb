@@ -102,8 +102,8 @@ Public Class Form1Tests
         Using form = Start()
             TypeInput(form, {"1", "2", "3", "4", "5", "6", "0", "7", "8"})
             Click(form, "btnLoadInput")
-            ' Typed but not loaded: Solve works on the board, not on the grid.
-            TypeInput(form, Goal)
+            ' Typed but not loaded, with a cell that is no number: Solve works on the board, not on the grid.
+            TypeInput(form, {"x", "2", "3", "4", "5", "6", "7", "8", "0"})
             Click(form, "btnSolve")
             Assert.Equal("Steps to solve:" & Environment.NewLine & "Move tile 7 Left" & Environment.NewLine & "Move tile 8 Left", Solution(form))
             Assert.Equal(Goal, Board(form))
