@@ -93,16 +93,20 @@ Public Class Form1
                 Using g As Graphics = Graphics.FromImage(tileBitmap)
                     If value <> 0 Then
 
-                        Dim sf As New StringFormat() With {
+                        Using sf As New StringFormat() With {
                             .Alignment = StringAlignment.Center,
                             .LineAlignment = StringAlignment.Center
-                        }
+                        }, tileFont As New Font("Segoe UI", 18, FontStyle.Bold)
 
-                        g.DrawString(value.ToString(), New Font("Segoe UI", 18, FontStyle.Bold), Brushes.Black, New RectangleF(0, 0, tileSize, tileSize), sf)
+                            g.DrawString(value.ToString(), tileFont, Brushes.Black, New RectangleF(0, 0, tileSize, tileSize), sf)
+                        End Using
                     End If
                 End Using
 
+                ' The old tile bitmap is released once the new one is shown.
+                Dim oldImage As Image = picBox.Image
                 picBox.Image = tileBitmap
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             Next
         Next
     End Sub
