@@ -239,7 +239,7 @@ Public Class Form1
         Dim visited As New HashSet(Of String)()
         Dim queue As New List(Of PuzzleState)()
         Dim startState As New PuzzleState() With {
-            .Board = CType(startBoard.Clone(), Integer(,)),
+            .Board = startBoard,
             .Moves = New List(Of String)(),
             .Priority = Heuristic(startBoard)
         }
